@@ -1,0 +1,1 @@
+<%@ Control AutoEventWireup="false" CodeBehind="GenericPopup.ascx.vb" Inherits="GenericPopup" %>
