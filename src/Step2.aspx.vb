@@ -605,7 +605,7 @@ Partial Class User_Step2
 
         ' Soccer selections are restored only in the soccer flow and only when a league was saved.
         If Request.QueryString("scr") = "1" And selections.SoccerLeagueID > 0 Then
-            Me.ddlTireBrand.SelectedValue = selections.TireModel
+            Me.ddlTireBrand.SelectedValue = selections.BrandID
             Me.ddlSoccerLeague.SelectedValue = selections.SoccerLeagueID
             Me.ddlTireModel.SelectedValue = selections.TireModelOther
             Me.txtRebateCode.Text = selections.SoccerRebateCode

@@ -14,16 +14,16 @@ Namespace MinoLix.Web
             HttpContext.Current.Trace.Write(typeName, methodName & "(" & methodParams & ")")
         End Sub
 
-        ''' <summary>Mails the exception to the ErrorMailTo address, with the delivery set in web.config;
-        ''' a pickup folder given as "~/..." lies in the web root.</summary>
+        ''' <summary>Mails the exception to the ErrorMailTo address, from and by the smtp settings of web.config
+        ''' (read here, as Mono's SmtpClient takes only the host from them); a pickup folder given as "~/..."
+        ''' lies in the web root.</summary>
         Public Sub SendErrorEmail(ByVal ex As Exception)
-            Using message As New MailMessage()
-                message.To.Add(ConfigurationManager.AppSettings("ErrorMailTo"))
-                message.Subject = ex.Message
-                message.Body = ex.ToString()
-                Dim client As New SmtpClient()
-                If client.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory AndAlso client.PickupDirectoryLocation.StartsWith("~") Then
-                    client.PickupDirectoryLocation = HostingEnvironment.MapPath(client.PickupDirectoryLocation)
+            Dim settings = CType(WebConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
+            Using message As New MailMessage(settings.From, ConfigurationManager.AppSettings("ErrorMailTo"), ex.Message, ex.ToString())
+                Dim client As New SmtpClient() With {.DeliveryMethod = settings.DeliveryMethod}
+                If settings.DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory Then
+                    Dim folder As String = settings.SpecifiedPickupDirectory.PickupDirectoryLocation
+                    client.PickupDirectoryLocation = If(folder.StartsWith("~"), HostingEnvironment.MapPath(folder), folder)
                 End If
                 client.Send(message)
             End Using
