@@ -11,9 +11,10 @@ fastcgi_port=${FASTCGI_PORT:-9642}
 export MONO_IOMAP=all
 
 install() {
-    if ! command -v fastcgi-mono-server4 >/dev/null || ! command -v nginx >/dev/null || ! command -v pg_ctlcluster >/dev/null; then
+    local packages="mono-complete mono-fastcgi-server4 nginx-light postgresql"
+    if ! dpkg -s $packages >/dev/null 2>&1; then
         apt-get update
-        DEBIAN_FRONTEND=noninteractive apt-get install -y mono-complete mono-fastcgi-server4 nginx-light postgresql
+        DEBIAN_FRONTEND=noninteractive apt-get install -y $packages
     fi
 }
 
