@@ -8,7 +8,6 @@ root=$(cd "$(dirname "$0")/.." && pwd)
 run="$root/.run"
 port=${PORT:-8642}
 fastcgi_port=${FASTCGI_PORT:-9642}
-export MONO_IOMAP=all
 
 install() {
     local packages="mono-complete mono-fastcgi-server4 nginx-light postgresql"
