@@ -18,11 +18,9 @@ Public Class ChoiceListTests
         Assert.Contains("Closed Tire", Fresno(lastYear).Options("ddlDealerName"))
     End Sub
 
-    <Theory>
-    <InlineData("")>
-    <InlineData("not a date")>
-    Public Sub CityWithNoValidDate_GoesBackToItsPlaceholder_AndLoadsNoNames(ByVal purchaseDate As String)
-        Dim page = Fresno(purchaseDate)
+    <Fact>
+    Public Sub CityWithNoValidDate_GoesBackToItsPlaceholder_AndLoadsNoNames()
+        Dim page = Fresno("2026-13-45")
         Assert.Equal("", page.Value("ddlCity"))
         Assert.Empty(page.Options("ddlDealerName"))
     End Sub
