@@ -18,7 +18,7 @@
                 <p>
                     <asp:TextBox ID="txtPurchaseDate" runat="server" />
                     <asp:ImageButton ID="btnCalander" runat="server" AlternateText="Calendar" CausesValidation="false" OnClientClick="return false;" />
-                    <ajaxToolkit:CalendarExtender ID="CalendarExtender1" runat="server" TargetControlID="txtPurchaseDate" Format="M/d/yyyy" />
+                    <ajaxToolkit:CalendarExtender ID="CalendarExtender1" runat="server" TargetControlID="txtPurchaseDate" />
                     <asp:RequiredFieldValidator ID="RequiredFieldValidator5" runat="server" ControlToValidate="txtPurchaseDate" ErrorMessage="Date of purchase is required." Display="Dynamic" />
                     <ajaxToolkit:ValidatorCalloutExtender ID="ValidatorCalloutExtender5" runat="server" TargetControlID="RequiredFieldValidator5" />
                 </p>

@@ -14,16 +14,9 @@ Namespace AjaxControlToolkit
         End Function
     End Class
 
-    ''' <summary>Shows the expected date format as the text box's placeholder.</summary>
+    ''' <summary>The date is typed in; no calendar is drawn.</summary>
     Public Class CalendarExtender
         Inherits ExtenderBase
-
-        Public Property Format() As String
-
-        Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
-            MyBase.OnPreRender(e)
-            FindTarget(TargetControlID).Attributes("placeholder") = Format
-        End Sub
     End Class
 
     ''' <summary>The validator shows its own message; the callout balloon is not drawn.</summary>
