@@ -424,7 +424,7 @@ Partial Class User_Step2
 
                     ' With scr=1, the rebate code, league and brand travel to step 3 in the query
                     ' string.
-                    HttpContext.Current.Response.Redirect("~/Obsalia/User/Step3.aspx?scr=" & Request.QueryString("scr") & "&rbc=" & txtRebateCode.Text.Trim() & "&slid=" & ddlSoccerLeague.SelectedValue & "&tbid=" & ddlTireBrand.SelectedValue)
+                    HttpContext.Current.Response.Redirect("~/Obsalia/User/Step3.aspx?scr=" & Request.QueryString("scr") & "&rbc=" & HttpUtility.UrlEncode(txtRebateCode.Text.Trim()) & "&slid=" & ddlSoccerLeague.SelectedValue & "&tbid=" & ddlTireBrand.SelectedValue)
                     HttpContext.Current.ApplicationInstance.CompleteRequest()
                 Else
                     HttpContext.Current.Response.Redirect("~/Obsalia/User/Step3.aspx", False)
@@ -447,13 +447,13 @@ Partial Class User_Step2
             ' provider is given.
             If DateTime.TryParseExact(txtPurchaseDate.Text, "M/d/yyyy", Nothing, System.Globalization.DateTimeStyles.None, MyDate) Then
                 If (MyDate > DateTime.Today) Then
-                    dateError.Append("'Date of purchase' cannot be in the future.")
+                    dateError.Append("'Date of purchase' cannot be in the future.<br />")
                     count += 1
                 End If
                 ' The range runs from one year before today through today, both ends included. A
                 ' purchase exactly one year before today passes; one day earlier fails.
                 If (MyDate < DateTime.Today.AddYears(-1)) Then
-                    dateError.Append("'Date of purchase' cannot be more than one year old.")
+                    dateError.Append("'Date of purchase' cannot be more than one year old.<br />")
                     count += 1
                 End If
             Else
@@ -473,6 +473,7 @@ Partial Class User_Step2
         End If
 
         If count > 0 Then
+            ModalPopup.Show(count & dateError.ToString())
             Return False
         Else
             Return True

@@ -29,9 +29,13 @@ Public Class NextTests
         Dim unsaved = SavedCart(login)
         For Each badDate In {"", "2026-12-01", DateText(DateTime.Today.AddDays(1)), DateText(DateTime.Today.AddYears(-1).AddDays(-1))}
             Assert.Null(PressNext(page, "txtPurchaseDate", badDate).Location)
+            Assert.Contains("1 error(s) found.", page.Html)
             Assert.Equal(unsaved, SavedCart(login))
         Next
-        Assert.Null(Filled(login, "").Post("", "btnNext", "Next", "txtInvoiceNum", "INV-42", "ddlTireSize", "2", "ddlCarModel", "2").Location)
+        Dim noLocation = Filled(login, "").Post("", "btnNext", "Next", "txtInvoiceNum", "INV-42", "ddlTireSize", "2", "ddlCarModel", "2")
+        Assert.Null(noLocation.Location)
+        Assert.Contains("1 error(s) found.", noLocation.Html)
+        Assert.Contains("There are multiple locations for this dealer.", noLocation.Html)
         Assert.Equal(unsaved, SavedCart(login))
         Dim yearBack = DateTime.Today.AddYears(-1)
         Assert.Equal("/Obsalia/User/Step3.aspx", PressNext(page, "txtPurchaseDate", DateText(yearBack)).Location)
