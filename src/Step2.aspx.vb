@@ -279,7 +279,6 @@ Partial Class User_Step2
 
 #Region "Page Event Handlers"
     Protected Sub User_Step2_Error(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Error
-        Dim Dummy As Integer = 0
 
 
     End Sub
@@ -407,7 +406,6 @@ Partial Class User_Step2
         step2Presenter.GetTireModels(Me.PromotionID, CByte(1), Me.ddlTireBrand.SelectedItem.Text)
     End Sub
     Protected Sub btnNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.Click
-        Dim dummy As String = "here"
         ' Only purchase date and dealer location are checked here. SavePageData parses the size,
         ' year, make and model values as integers, so those selections must already be valid.
         If ValidatePageData() Then
