@@ -302,14 +302,14 @@ Partial Class User_Step2
             End If
             ' get the cartID from user profile. if it doesn't exist send user back to dashboard
             If Profile.CartID > 0 Then
-                Me.CartID = Integer.Parse(Profile.CartID)
+                Me.CartID = Profile.CartID
             Else
                 HttpContext.Current.Response.Redirect("~/Obsalia/dashboard.aspx", False)
             End If
           
             ' get the promotionID from user profile. if it doesn't exist send user back to dashboard
             If Profile.PromotionID > 0 Then
-                Me.PromotionID = Integer.Parse(Profile.PromotionID)
+                Me.PromotionID = Profile.PromotionID
             Else
                 HttpContext.Current.Response.Redirect("~/Obsalia/dashboard.aspx", False)
             End If
@@ -403,7 +403,7 @@ Partial Class User_Step2
     ''' text is passed, not its value.
     ''' </summary>
     Protected Sub ddlTireBrand_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        step2Presenter.GetTireModels(Me.PromotionID, CByte(1), Me.ddlTireBrand.SelectedItem.Text)
+        step2Presenter.GetTireModels(Me.PromotionID, 1, Me.ddlTireBrand.SelectedItem.Text)
     End Sub
     Protected Sub btnNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnNext.Click
         ' Only purchase date and dealer location are checked here. SavePageData parses the size,
@@ -502,7 +502,7 @@ Partial Class User_Step2
         If String.IsNullOrEmpty(Request.QueryString("scr")) OrElse Request.QueryString("scr") = "0" Then
             step2Presenter.GetTireModels(Me.PromotionID)
         ElseIf Not Me.ddlTireBrand.SelectedItem Is Nothing AndAlso Integer.Parse(Me.ddlTireBrand.SelectedValue) > -1 Then
-            step2Presenter.GetTireModels(Me.PromotionID, CByte(1), Me.ddlTireBrand.SelectedItem.Text)
+            step2Presenter.GetTireModels(Me.PromotionID, 1, Me.ddlTireBrand.SelectedItem.Text)
         End If
 
         If Request.QueryString("scr") = "1" Then
