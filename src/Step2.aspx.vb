@@ -668,14 +668,14 @@ Partial Class User_Step2
         step2Presenter.GetTireSizes(Me.PromotionID, Me.ddlTireModel.SelectedValue)
 
     End Sub
-    Protected Sub LoadVehicleMakeData(ByVal yearD As Integer)
+    Protected Sub LoadVehicleMakeData(ByVal yearID As Integer)
         Dim methodName = "LoadVehicleMakeData"
         Dim methodParams As String = String.Empty
 
-        methodParams = "yearD=" + yearD.ToString()
+        methodParams = "yearID=" + yearID.ToString()
         Diagnostics.CurrentContext.AddTraceInfo(Me.GetType().Name, methodName, methodParams)
 
-        step2Presenter.GetVehicleMakes(Me.PromotionID, yearD)
+        step2Presenter.GetVehicleMakes(Me.PromotionID, yearID)
 
     End Sub
     ''' <summary>
